@@ -46,10 +46,9 @@ Public Module VB6Methods
         pForm.Carrega()
     End Sub
 
-    ' Fecha e descarrega: um formulário modal é descartado quando Show retorna.
+    ' Fecha o formulário; Show(Modal) então retorna e o descarta.
     Public Sub Unload6(ByVal pForm As VB6Form)
         pForm.Close()
-        If Not pForm.Modal Then pForm.Dispose()
     End Sub
 
     Public Function MsgBox6(ByVal Prompt As Object, ByVal Buttons As MsgBoxStyle, ByVal Title As Object) As MsgBoxResult
