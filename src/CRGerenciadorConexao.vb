@@ -124,7 +124,6 @@ Imports CRCnxSvr80
         Dim lCron As Boolean = False
 
         ' Cleared on every call so a report DSN from an earlier call is never reused.
-        ' pDSNRelatorios goes only into oCfgCon, so on that path this stays empty.
         mDSNRel = ""
         mDirRoot = pDirSistema
         If pDirSistema <> "" Then
@@ -151,6 +150,7 @@ Imports CRCnxSvr80
 
         If pDirSistema <> "" Then
             oCfgCon.CR_DSNRelatorios = pDSNRelatorios
+            mDSNRel = pDSNRelatorios
             oRegMgr.DirSistema = lTmpDir & "Bin\"
             ' The flag is True only when the version string is exactly "7.7".
             mRegs = oRegMgr.BuscaRegistros(IIf(mVersao = "7.7", True, False))
@@ -386,15 +386,14 @@ Imports CRCnxSvr80
                             mBDCnxString = "DSN=" & mReg.FonteDados
 23000:
                             ' Trusted: the main string relies on the DSN's own login, and the
-                            ' report string sends blank UID and PWD.
-                            mBDCnxStrRelats = "DSN=" & mDSNRel & ";UID= ;PWD="
+                            ' report string puts the server in DSN and the data source in DSQ.
+                            mBDCnxStrRelats = "DSN=" & mReg.Servidor & ";DSQ=" & mReg.FonteDados & ";UID=<<Use Integrated Security>>"
 24000:
                         Else
 25000:
                             mBDCnxString = "DSN=" & mReg.FonteDados & ";UID=" & mReg.UserID & ";PWD=" & mReg.UserPWD
 26000:
-                            ' The report string puts the server in DSN and the data source in DSQ.
-                            mBDCnxStrRelats = "DSN=" & mReg.Servidor & ";DSQ=" & mReg.FonteDados & ";UID=<<Use Integrated Security>>"
+                            mBDCnxStrRelats = "DSN=" & mDSNRel & ";UID=" & mReg.UserID & ";PWD=" & mReg.UserPWD
 27000:
                         End If
 28000:
@@ -519,6 +518,8 @@ Imports CRCnxSvr80
 83000:
                 End If
 84000:
+                ' The same object serves every call, so an earlier session is closed first.
+                If .State = ADODB.ObjectStateEnum.adStateOpen Then .Close()
                 .Open(mBDCnxString)
 85000:
 86000:
@@ -559,6 +560,7 @@ Imports CRCnxSvr80
 
             ' Tratamento de Erro
         Catch ex As Exception
+            If mCon.State = ADODB.ObjectStateEnum.adStateOpen Then mCon.Close()
             Throw ex
         End Try
 

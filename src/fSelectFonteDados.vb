@@ -38,6 +38,7 @@ Friend Class fSelectFonteDados
             Else
                 DsnInformado = False
             End If
+            objRegistry.Close()
         End If
 
         If DsnInformado Then

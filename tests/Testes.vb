@@ -212,15 +212,15 @@ Public Class CRGerenciadorConexaoTestes
         Registry.LocalMachine.DeleteSubKeyTree("SOFTWARE\Humanus\t5")
         Dim oGer = Gerenciador("t5")
         Assert.Equal("FOLHA", oGer.CR_AbreConexao(0, True, New TD_ConexaoAtiva, sDir, "REL").FonteDados)
-        Assert.Equal("DSN=FOLHA;UID=humanus;PWD=humanus", oGer.CR_BDCnxStrRelats)
+        Assert.Equal("DSN=REL;UID=humanus;PWD=humanus", oGer.CR_BDCnxStrRelats)
     End Sub
 
     <Fact> Public Sub J6_CadeiasDeConexao()
         Prepara("t6", "")
         ' Metodo, TipoBD, Trusted, PersistSecInfo, OleDBNET; cadeia principal; cadeia dos relatórios.
         For Each c In {({0, 0, False, False, 0, "DSN=BASE", "DSN=BASE"}),
-                       ({0, 2, True, False, 0, "DSN=BASE", "DSN=RELAT;UID= ;PWD="}),
-                       ({0, 2, False, False, 0, "DSN=BASE;UID=u;PWD=p", "DSN=SRV;DSQ=BASE;UID=<<Use Integrated Security>>"}),
+                       ({0, 2, True, False, 0, "DSN=BASE", "DSN=SRV;DSQ=BASE;UID=<<Use Integrated Security>>"}),
+                       ({0, 2, False, False, 0, "DSN=BASE;UID=u;PWD=p", "DSN=RELAT;UID=u;PWD=p"}),
                        ({0, 1, False, False, 0, "DSN=BASE;UID=u;PWD=p", "DSN=RELAT;UID=u;PWD=p"}),
                        ({1, 0, False, False, 0, "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=/b.mdb", "DSN=RELAT"}),
                        ({1, 2, True, True, 0, "Provider=SQLOLEDB.1;Initial Catalog=BASE;Data Source=SRV;Persist Security Info=True;Integrated Security =1", "DSN=SRV;DSQ=BASE;UID=<<Use Integrated Security>>"}),

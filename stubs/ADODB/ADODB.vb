@@ -22,6 +22,11 @@ Public Enum ParameterDirectionEnum
     adParamInput = 1
 End Enum
 
+Public Enum ObjectStateEnum
+    adStateClosed = 0
+    adStateOpen = 1
+End Enum
+
 Public Enum CommandTypeEnum
     adCmdStoredProc = 4
 End Enum
@@ -31,9 +36,11 @@ Public Class Connection
     Public CursorLocation As CursorLocationEnum = CursorLocationEnum.adUseServer
     ' Nothing numa conexão OLE DB.
     Friend mOdbc As OdbcConnection
+    Public State As ObjectStateEnum = ObjectStateEnum.adStateClosed
 
+    ' Como no ADO, Open numa conexão já aberta falha.
     Public Sub Open(ByVal ConnectionString As String)
-        If mOdbc IsNot Nothing Then mOdbc.Close()
+        If State = ObjectStateEnum.adStateOpen Then Throw New InvalidOperationException("Operation is not allowed when the object is open.")
         mOdbc = Nothing
         If ConnectionString.StartsWith("DSN=", StringComparison.OrdinalIgnoreCase) Then
             mOdbc = New OdbcConnection(ConnectionString)
@@ -42,6 +49,12 @@ Public Class Connection
         Else
             Console.Error.WriteLine("ADODB (substituto) Open: " & ConnectionString)
         End If
+        State = ObjectStateEnum.adStateOpen
+    End Sub
+
+    Public Sub Close()
+        If mOdbc IsNot Nothing Then mOdbc.Close()
+        State = ObjectStateEnum.adStateClosed
     End Sub
 
     Public Sub Execute(ByVal CommandText As String)
