@@ -101,7 +101,7 @@ Public Class CRGerenciadorConexaoTestes
         End Try
     End Function
 
-    <Fact> Public Sub J1_AberturaSilenciosaUsaORegistroPadrao()
+    <Fact> Public Sub AberturaSilenciosaUsaORegistroPadrao()
         Prepara("t1", RH & FOLHA & PONTO)
         Dim oGer = Gerenciador("t1")
         Dim r = oGer.CR_AbreConexao(0, True, New TD_ConexaoAtiva)
@@ -126,7 +126,7 @@ Public Class CRGerenciadorConexaoTestes
         Assert.Equal("RH", ComDialogo(Function() Gerenciador("t1d").CR_AbreConexao(0, False, New TD_ConexaoAtiva)).FonteDados)
     End Sub
 
-    <Fact> Public Sub J2_DialogoEscolheFiltraECancela()
+    <Fact> Public Sub DialogoEscolheFiltraECancela()
         Prepara("t2", RH & FOLHA & PONTO)
         Dim oLinhas() As String = Nothing
         ' A busca filtra sem caixa; a linha filtrada leva ao seu registro; Enter confirma.
@@ -168,7 +168,7 @@ Public Class CRGerenciadorConexaoTestes
         Assert.Equal("", oGer.CR_BDCnxString)
     End Sub
 
-    <Fact> Public Sub J3_DialogoComNomeInformado()
+    <Fact> Public Sub DialogoComNomeInformado()
         Prepara("t3", RH & FOLHA & PONTO, "1")
         Dim sMensagem As String = ""
         Dim r = ComDialogo(Function() Gerenciador("t3").CR_AbreConexao(0, False, New TD_ConexaoAtiva),
@@ -176,7 +176,7 @@ Public Class CRGerenciadorConexaoTestes
                                Assert.False(Ctl(f, "List1").Visible)
                                Assert.Equal(8, Ctl(f, "frList1").Left)
                                Ctl(f, "txDsnInformado").Text = "xpto"
-                               Dispara(Ctl(f, "txDsnInformado"), "OnKeyPress", New KeyPressEventArgs(ChrW(13)))
+                               Dispara(Ctl(f, "txDsnInformado"), "OnKeyPress", New KeyPressEventArgs(ControlChars.Cr))
                            End Sub,
                            Sub(f) sMensagem = Mensagem(f),
                            Sub(f)
@@ -188,14 +188,14 @@ Public Class CRGerenciadorConexaoTestes
         ' Sem registros.
         Prepara("t3b", "", "1")
         r = ComDialogo(Function() Gerenciador("t3b").CR_AbreConexao(0, False, New TD_ConexaoAtiva),
-                       Sub(f) Dispara(Ctl(f, "txDsnInformado"), "OnKeyPress", New KeyPressEventArgs(ChrW(13))),
+                       Sub(f) Dispara(Ctl(f, "txDsnInformado"), "OnKeyPress", New KeyPressEventArgs(ControlChars.Cr)),
                        Sub(f) sMensagem = Mensagem(f),
                        Sub(f) CType(Ctl(f, "btCancela"), Button).PerformClick())
         Assert.Equal("Não há Fontes de Dados cadastradas!", sMensagem)
         Assert.Null(r.FonteDados)
     End Sub
 
-    <Fact> Public Sub J4_FonteInformadaPeloChamador()
+    <Fact> Public Sub FonteInformadaPeloChamador()
         Prepara("t4", RH & FOLHA & PONTO)
         Dim oGer = Gerenciador("t4")
         Dim r = oGer.CR_AbreConexao(0, False, New TD_ConexaoAtiva With {.FonteDados = " folha "})
@@ -207,7 +207,7 @@ Public Class CRGerenciadorConexaoTestes
         Assert.Equal("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=/x.mdb", oGer.CR_BDCnxString)
     End Sub
 
-    <Fact> Public Sub J5_SeisArgumentosSemRegistro()
+    <Fact> Public Sub SeisArgumentosSemRegistro()
         Dim sDir = Prepara("t5", FOLHA & PONTO)
         Registry.LocalMachine.DeleteSubKeyTree("SOFTWARE\Humanus\t5")
         Dim oGer = Gerenciador("t5")
@@ -215,7 +215,7 @@ Public Class CRGerenciadorConexaoTestes
         Assert.Equal("DSN=REL;UID=humanus;PWD=humanus", oGer.CR_BDCnxStrRelats)
     End Sub
 
-    <Fact> Public Sub J6_CadeiasDeConexao()
+    <Fact> Public Sub CadeiasDeConexao()
         Prepara("t6", "")
         ' Metodo, TipoBD, Trusted, PersistSecInfo, OleDBNET; cadeia principal; cadeia dos relatórios.
         For Each c In {({0, 0, False, False, 0, "DSN=BASE", "DSN=BASE"}),
@@ -239,7 +239,7 @@ Public Class CRGerenciadorConexaoTestes
         Assert.Equal("DSN=FOLHA;UID=humanus;PWD=humanus", oGer2.CR_BDCnxStrRelats)
     End Sub
 
-    <Fact> Public Sub J7_PreparaASessao()
+    <Fact> Public Sub PreparaASessao()
         Prepara("t7", RH & FOLHA)
         Dim oErro As New StringWriter
         Dim oSaida = Console.Error
@@ -269,7 +269,7 @@ Public Class CRGerenciadorConexaoTestes
         oGer.CR_BDConexao.Execute("SELECT CAST('13/01/2020' AS date)")
     End Sub
 
-    <Fact> Public Sub J8_ErrosAoChamador()
+    <Fact> Public Sub ErrosAoChamador()
         Assert.Equal(1014, NroErro(Sub() Gerenciador(" ").CR_AbreConexao(0, True, New TD_ConexaoAtiva)))
         Registry.LocalMachine.DeleteSubKeyTree("SOFTWARE\Humanus\t8", False)
         Assert.Equal(1030, NroErro(Sub() Gerenciador("t8").CR_AbreConexao(0, True, New TD_ConexaoAtiva)))
