@@ -29,7 +29,7 @@ Friend Class fSelectFonteDados
         DsnInformado = False
 
         Dim objRegistry As RegistryKey
-        objRegistry = Registry.LocalMachine.OpenSubKey("SOFTWARE\\Humanus\\" & iVersaoHumanus & "\\Aplicativo", False)
+        objRegistry = Registry.LocalMachine.OpenSubKey("SOFTWARE\Humanus\" & iVersaoHumanus & "\Aplicativo", False)
         If Not IsNothing(objRegistry) Then
             ' Only a value of exactly "1" turns on typed mode; a missing key or value keeps the
             ' list.
