@@ -153,13 +153,13 @@ Imports CRCnxSvr80
             mDSNRel = pDSNRelatorios
             oRegMgr.DirSistema = lTmpDir & "Bin\"
             ' The flag is True only when the version string is exactly "7.7".
-            mRegs = oRegMgr.BuscaRegistros(IIf(mVersao = "7.7", True, False))
+            mRegs = oRegMgr.BuscaRegistros(mVersao = "7.7")
         Else
             oCfgCon = oCfgMgr.CR_CarregaCfgConexao(mVersao)
             If oCfgCon IsNot Nothing Then
                 oRegMgr.DirSistema = lTmpDir & "Bin\"
                 mDSNRel = oCfgCon.CR_DSNRelatorios
-                mRegs = oRegMgr.BuscaRegistros(IIf(mVersao = "7.7", True, False))
+                mRegs = oRegMgr.BuscaRegistros(mVersao = "7.7")
             Else
                 Err.Raise(1030, "AbreConexao", "", "HUMANUS")
             End If
@@ -196,7 +196,6 @@ Imports CRCnxSvr80
         If pConexaoAtiva.FonteDados Is Nothing Then
             ' No data source was passed, so a record is chosen here. lCron is sent as
             ' pPrimeiraConexao.
-            lTmp = Nothing
             lCron = True
             If Not (mRegs Is Nothing) Then
                 ' A single record is used without asking, whatever Silecioso or pB1 say.
@@ -309,7 +308,6 @@ Imports CRCnxSvr80
                 End If
             Next
             ' Abre a Conexão...
-            lTmp = Nothing
             lTmp = pConexaoAtiva
             ' Obtem as Configurações da Conexao que vem do SRVApp...
             mReg = New CRCfgMgr80.CRRegConexao()
@@ -436,8 +434,7 @@ Imports CRCnxSvr80
 46000:
                         mBDCnxString = mBDCnxString & ";Data Source=" & mReg.Servidor ' Servidor
 47000:
-                        ' CInt(True) is -1, so any nonzero stored value counts as true.
-                        If CInt(mReg.PersistSecInfo) Then
+                        If mReg.PersistSecInfo Then
 48000:
                             mBDCnxString = mBDCnxString & ";Persist Security Info=True"
 49000:
@@ -451,7 +448,7 @@ Imports CRCnxSvr80
 53000:
                             ' ProtIntSec is written as an integer, e.g. 1 gives "Integrated
                             ' Security =1".
-                            mBDCnxString = mBDCnxString & ";Integrated Security =" & CInt(mReg.ProtIntSec)
+                            mBDCnxString = mBDCnxString & ";Integrated Security =" & mReg.ProtIntSec
 54000:
                             mBDCnxStrRelats = "DSN=" & mReg.Servidor & ";DSQ=" & mReg.FonteDados & ";UID=<<Use Integrated Security>>"
 55000:
@@ -573,8 +570,8 @@ Imports CRCnxSvr80
                                      ByVal pRole As String, _
                                      ByVal pSenha As String)
         Dim ocmd As New ADODB.CommandClass
-        Dim p1 As New ADODB.ParameterClass
-        Dim p2 As New ADODB.ParameterClass
+        Dim p1 As ADODB.ParameterClass
+        Dim p2 As ADODB.ParameterClass
 
         p1 = ocmd.CreateParameter("NomeRegra", ADODB.DataTypeEnum.adVarChar, ADODB.ParameterDirectionEnum.adParamInput, 25)
         ocmd.Parameters.Append(p1)

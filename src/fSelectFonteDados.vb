@@ -12,7 +12,6 @@ Friend Class fSelectFonteDados
     WriteOnly Property Registros() As Microsoft.VisualBasic.Collection
         Set(ByVal loRegs As Microsoft.VisualBasic.Collection)
 
-            mRegs = New Microsoft.VisualBasic.Collection
             mRegs = loRegs
 
         End Set
