@@ -121,7 +121,7 @@ Imports CRCnxSvr80
 
         ' Se a Conexão não foi passada pelo SRVApp ler do arquivo...
         ' Primeiro Ler a Configuraçao- Não passado pelo SrvApp
-        Dim lCron As Boolean = False
+        Dim lPrimeiraConexao As Boolean = False
 
         ' Cleared on every call so a report DSN from an earlier call is never reused.
         mDSNRel = ""
@@ -194,9 +194,8 @@ Imports CRCnxSvr80
         oSvrCon = oCnxSvr.ConexaoAtiva
         '
         If pConexaoAtiva.FonteDados Is Nothing Then
-            ' No data source was passed, so a record is chosen here. lCron is sent as
-            ' pPrimeiraConexao.
-            lCron = True
+            ' No data source was passed, so a record is chosen here.
+            lPrimeiraConexao = True
             If Not (mRegs Is Nothing) Then
                 ' A single record is used without asking, whatever Silecioso or pB1 say.
                 If mRegs.Count = 1 Then
@@ -290,7 +289,7 @@ Imports CRCnxSvr80
                 oSvrCon.UseSPAppRole = mReg.UseSPAppRole
                 lTmp.UseSPAppRole = mReg.UseSPAppRole
                 ' Abre a Conexão...
-                Call sAbreConexao(pTipoCursor, lCron)
+                Call sAbreConexao(pTipoCursor, lPrimeiraConexao)
                 '
                 fCR_AbreConexao = lTmp
             Else
