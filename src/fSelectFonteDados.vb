@@ -123,7 +123,7 @@ Friend Class fSelectFonteDados
 
         sFonteDados = ""
         'tecla enter?
-        If KeyAscii = 13 Then
+        If KeyAscii = Keys.Return Then
             'sim
             If List1.ListCount = 0 Then
                 MsgBox6("Não há Fontes de Dados cadastradas!", vbCritical, "Crítica")
@@ -205,7 +205,7 @@ Friend Class fSelectFonteDados
     End Sub
 
     Private Sub List1_KeyUp(ByRef keyCode As Short, ByRef shift As Short) Handles List1.KeyUp
-        If keyCode = 13 Then
+        If keyCode = Keys.Return Then
             btContinua_Click(Nothing, Nothing)
         End If
     End Sub
